@@ -1,0 +1,43 @@
+Namespace SOLROTIATools.Tablescheck
+   ''' <summary>
+   ''' Friend keeps this class inside the assembly; other code reaches it through the ITablesCheck
+   ''' interface.
+   ''' </summary>
+   Friend Class Swood
+      Implements ITablesCheck
+
+      Private _solrotiaSettingsName As String
+      ''' <summary>
+      ''' Typed as the SolrotiaTool flags enum, so one value can name a single tool or several
+      ''' combined.
+      ''' </summary>
+      Private _tool As Database.SolrotiaTool
+
+#Region "Properties"
+    Public ReadOnly Property SolrotiaSettingsName() As String Implements Tablescheck.ITablesCheck.SolrotiaSettingsName
+      Get
+        Return Nothing
+      End Get
+    End Property
+
+
+    Public ReadOnly Property Tool() As Database.SolrotiaTool Implements Tablescheck.ITablesCheck.Tool
+      Get
+        Return Nothing
+      End Get
+    End Property
+#End Region
+
+#Region "Methods"
+
+    Public Function MainTablesExists(sqlUtil As SqlUtil, ByRef returnError As Exception) As Boolean Implements Tablescheck.ITablesCheck.MainTablesExists
+      Return True
+    End Function
+
+
+    Public Function TableCheck(sqlUtil As SqlUtil, version As Version, ByRef returnError As Exception) As Version Implements Tablescheck.ITablesCheck.TableCheck
+        Return Nothing
+         End Function
+#End Region
+   End Class
+End Namespace

@@ -1,0 +1,52 @@
+Imports SOLROTIA.FrameWork.Common.Database
+
+Namespace SOLROTIATools.Tablescheck
+    ''' <summary>
+    ''' Table check for the TempDb tool; it touches no schema.
+    ''' </summary>
+    Class TempDb
+        Implements ITablesCheck
+
+        ''' <summary>
+        ''' Type of Target Db
+        ''' </summary>
+        Private _solrotiaSettingsName As String
+
+        ''' <summary>
+        ''' Type of Target Db
+        ''' </summary>
+        Public ReadOnly Property SolrotiaSettingsName As String Implements ITablesCheck.SolrotiaSettingsName
+            Get
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Type of Tools
+        ''' </summary>
+        Private _tooltype As Database.SolrotiaTool
+
+        ''' <summary>
+        ''' Type of Tools
+        ''' </summary>
+        Public ReadOnly Property Tool As Database.SolrotiaTool Implements ITablesCheck.Tool
+            Get
+            End Get
+        End Property
+
+
+        ''' <summary>
+        ''' Always True without running a query; sqlUtil is unused and returnError keeps the
+        ''' caller's value.
+        ''' </summary>
+        Public Function MainTablesExists(ByVal sqlUtil As SqlUtil, ByRef returnError As System.Exception) As Boolean Implements ITablesCheck.MainTablesExists
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' Always returns Nothing for any version passed, and creates or alters no table.
+        ''' </summary>
+        Public Function TableCheck(ByVal sqlUtil As SqlUtil, ByVal version As System.Version, ByRef returnError As System.Exception) As System.Version Implements ITablesCheck.TableCheck
+            Return Nothing
+        End Function
+    End Class
+End Namespace
