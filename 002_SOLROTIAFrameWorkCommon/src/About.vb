@@ -16,7 +16,10 @@ Public Class About
                               ByVal license As License, _
                               ByVal cultureInfo As System.Globalization.CultureInfo, _
                               ByVal owner As Object)
-
+        Dim company As String = New ApplicationServices.AssemblyInfo(GetType(About).Assembly).CompanyName
+        Using frm As New SolrotiaAbout(title, version, copyright, company, description, productname, trademark, infotextHtml)
+            frm.ShowDialog(GetWindowFromOwner(owner))
+        End Using
     End Sub
 
     ''' <summary>
@@ -25,9 +28,8 @@ Public Class About
     Public Shared ReadOnly Property Html() As AboutHtml
         Get
             ' AboutHtml has a Friend constructor, so code outside this assembly can only reach it
-            ' through this property. The property currently yields Nothing, so callers must check
-            ' for Nothing before calling its members.
-            Return Nothing
+            ' through this property.
+            Return New AboutHtml()
         End Get
     End Property
 End Class
@@ -86,10 +88,31 @@ Public NotInheritable Class AboutHtml
     ''' </summary>
     Public Function StandardHtml( _
         ByVal type As StandardHtmlType) As String
-        ' Yields Nothing for every StandardHtmlType value, including None, so callers must handle
-        ' a Nothing result.
-        Return Nothing
+        ' The resources name the page of each text: the AGB pages are linked on the home page,
+        ' the empty body and None give a document without content.
+        Select Case type
+            Case StandardHtmlType.AgbGermany
+                Return AgbDocument(My.Resources.AGB_de_HTML)
+            Case StandardHtmlType.AgbAustria
+                Return AgbDocument(My.Resources.AGB_at_HTML)
+            Case StandardHtmlType.AgbSwitzerland
+                Return AgbDocument(My.Resources.AGB_ch_HTML)
+            Case StandardHtmlType.EmptyBopdy
+                Return Document(My.Resources.Leer_HTML, "")
+            Case Else
+                Return Document("", "")
+        End Select
     End Function
+
+    Private Shared Function AgbDocument(ByVal page As String) As String
+        Dim url As String = My.Application.goWebUrl & "/" & page
+        Return Document(page, "<p><a href=""" & url & """>" & url & "</a></p>")
+    End Function
+
+    Private Shared Function Document(ByVal title As String, ByVal body As String) As String
+        Return "<html><head><meta charset=""utf-8""><title>" & title & "</title></head><body>" & body & "</body></html>"
+    End Function
+
     ''' <summary>
     ''' Creates a new valid HTML text by adding a new caption and given text to a 
     ''' given original HTML text.
@@ -99,9 +122,8 @@ Public NotInheritable Class AboutHtml
         ByVal caption As String, _
         ByVal text As String, _
         ByVal position As Position) As String
-        ' Yields Nothing whatever html, caption, text and position are passed, so the result
-        ' cannot replace the original document without a Nothing check.
-        Return Nothing
+        Dim fragment As String = "<h3>" & Net.WebUtility.HtmlEncode(caption) & "</h3><p>" & Net.WebUtility.HtmlEncode(text) & "</p>"
+        Return HtmlAdd(html, fragment, position)
     End Function
 
     ''' <summary>
@@ -112,8 +134,16 @@ Public NotInheritable Class AboutHtml
         ByVal html As String, _
         ByVal htmlInsidebBody As String, _
         ByVal position As Position) As String
-        ' Yields Nothing whatever html, htmlInsidebBody and position are passed; callers should
-        ' keep the original html when the result is Nothing.
-        Return Nothing
+        ' Text without a body becomes the body of a new document.
+        If html Is Nothing OrElse html.IndexOf("<body", StringComparison.OrdinalIgnoreCase) < 0 OrElse html.IndexOf("</body>", StringComparison.OrdinalIgnoreCase) < 0 Then
+            html = Document("", html)
+        End If
+        Dim index As Integer
+        If position = Position.Beginn Then
+            index = html.IndexOf(">"c, html.IndexOf("<body", StringComparison.OrdinalIgnoreCase)) + 1
+        Else
+            index = html.IndexOf("</body>", StringComparison.OrdinalIgnoreCase)
+        End If
+        Return html.Insert(index, htmlInsidebBody)
     End Function
 End Class

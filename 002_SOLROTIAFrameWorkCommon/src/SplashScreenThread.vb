@@ -5,8 +5,7 @@ Friend Class SplashScreenThread
     Private _thread As Thread
     Public Sub Show(ByVal title As String, ByVal description As String, ByVal version As String, ByVal copyright As String, ByVal secondsForShow As Integer, ByVal secondsToClose As Integer, ByVal register As Boolean, ByVal cultureInfo As System.Globalization.CultureInfo, ByVal lic As License, ByVal owner As Object)
         If cultureInfo Is Nothing Then cultureInfo = Tools.CultureInfoFromExecutingAssembly()
-        _frm = New SolrotiaSplashScreen
-        _frm.Initialize(title, description, version, copyright, secondsForShow, secondsToClose, register, cultureInfo, lic, owner)
+        _frm = New SolrotiaSplashScreen(title, description, version, copyright, secondsForShow, secondsToClose, register, cultureInfo, lic, True, GetWindowFromOwner(owner))
         _thread = New Thread(AddressOf ShowSplashScreen)
         ' Starts as a background thread, so the process can still exit before the form has been
         ' shown.
@@ -24,7 +23,7 @@ Friend Class SplashScreenThread
         Application.Run()
     End Sub
 
-    Private Sub Stop_Thread() Handles _frm.CloseSplashScreen
+    Private Sub Stop_Thread() Handles _frm.CloseForm
         _thread = Nothing
         System.Windows.Forms.Application.ExitThread()
     End Sub

@@ -21,31 +21,31 @@ Namespace SOLROTIATools
 #Region "Properties"
     Public Shared ReadOnly Property Server() As String
       Get
-        Return Nothing
+        Return _server
       End Get
     End Property
 
     Public Shared ReadOnly Property Database() As String
       Get
-        Return Nothing
+        Return _database
       End Get
     End Property
 
     Public Shared ReadOnly Property User() As String
       Get
-        Return Nothing
+        Return _user
       End Get
     End Property
 
     Public Shared ReadOnly Property Password() As String
       Get
-        Return Nothing
+        Return _password
       End Get
     End Property
 
     Public Shared ReadOnly Property IntegradedSecurity() As Boolean
       Get
-        Return True
+        Return _integratedSecurity
       End Get
     End Property
 

@@ -26,7 +26,7 @@ Namespace My.Resources
         Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("System.Web.Resources.Language", GetType(Language).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("SOLROTIA.FrameWork.Common.Language", GetType(Language).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan

@@ -78,6 +78,14 @@ Namespace My.Resources
             Get
                 Return ResourceManager.GetString("Leer_HTML", resourceCulture)
             End Get
+        End Property        
+        '''<summary>
+        '''  Sucht eine lokalisierte Ressource vom Typ System.Drawing.Bitmap.
+        '''</summary>
+        Friend ReadOnly Property SymbolKlein() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("SymbolKlein", resourceCulture), System.Drawing.Bitmap)
+            End Get
         End Property
     End Module
 End Namespace

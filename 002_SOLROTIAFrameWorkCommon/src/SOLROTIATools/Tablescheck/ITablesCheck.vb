@@ -1,4 +1,4 @@
-Imports SOLROTIA.FrameWork.Common.Database
+Imports SOLROTIA.FrameWork.Common.SOLROTIATools.Database
 
 Namespace SOLROTIATools.Tablescheck
     Interface ITablesCheck
