@@ -3,7 +3,7 @@ Public Enum SwxVersions
     None
 
     ''' <summary>
-    ''' Values rise by one from 9, so the last member is 29; inserting a member shifts every later
+    ''' Values rise by one from 9, so the last member is 33; inserting a member shifts every later
     ''' value.
     ''' </summary>
     SolidWorks2001 = 9
@@ -27,6 +27,10 @@ Public Enum SwxVersions
     SolidWorks2019
     SolidWorks2020
     SolidWorks2021
+    SolidWorks2022
+    SolidWorks2023
+    SolidWorks2024
+    SolidWorks2025
 
 End Enum
 
@@ -38,5 +42,16 @@ Public Enum VersionNumberValidationStates
     IsSmallerVersion
     IsAcceptedVersion
     IsAcceptedBetaVersion
+
+End Enum
+
+''' <summary>
+''' What an add-in's enable method answers SolidWorks: the item deselected and disabled, or
+''' deselected and enabled.
+''' </summary>
+Public Enum VisStates
+
+    Disabled = 0
+    Enabled = 1
 
 End Enum
