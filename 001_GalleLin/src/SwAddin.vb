@@ -23,8 +23,8 @@ Partial Public Class SwAddin
     Private WithEvents _swAssy As AssemblyDoc
     Private WithEvents _swDrw As DrawingDoc
     Private _versionOk As Boolean
-    Private Const MinimumAllowedSwxVersion As SwxVersions = SwxVersions.Sw2018
-    Private Const MaximumAllowedSwxVersion As SwxVersions = SwxVersions.Sw2025
+    Private Const MinimumAllowedSwxVersion As SwxVersions = SwxVersions.SolidWorks2018
+    Private Const MaximumAllowedSwxVersion As SwxVersions = SwxVersions.SolidWorks2025
     Dim iCmdMgr As ICommandManager
     Dim addinID As Integer
     Dim openDocs As Hashtable
@@ -187,23 +187,41 @@ Partial Public Class SwAddin
         ' Only Allowed and AllowedBeta return True; a beta shows a warning first, and both
         ' rejected states show an error and return False.
         Select Case versionValidationState
-            Case VersionNumberValidationStates.Allowed
+            Case VersionNumberValidationStates.IsAcceptedVersion
                 resultValue = True
 
-            Case VersionNumberValidationStates.AllowedBeta
+            Case VersionNumberValidationStates.IsAcceptedBetaVersion
                 MessageBox.Show(My.Resources.Language.VersionValidation_BetaVersionMsg, My.Resources.Language.VersionValidation_BetaVersionTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 resultValue = True
 
-            Case VersionNumberValidationStates.NotAllowedTooSmall
+            Case VersionNumberValidationStates.IsSmallerVersion
                 ' Placeholders are filled in order: installed year, add-in version, minimum year,
                 ' maximum year.
                 MessageBox.Show(String.Format(My.Resources.Language.VersionValidation_SmallerVersionMsg, installedYear, _version, minSwxVersion, maxSwxVersion), My.Resources.Language.VersionValidation_SmallerVersionTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
 
-            Case VersionNumberValidationStates.NotAllowedTooBig
+            Case VersionNumberValidationStates.IsGreaterVersion
                 MessageBox.Show(String.Format(My.Resources.Language.VersionValidation_GreaterVersionMsg, installedYear, _version, minSwxVersion, maxSwxVersion), My.Resources.Language.VersionValidation_GreaterVersionTitle, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
 
         Return resultValue
+    End Function
+
+    ''' <summary>
+    ''' SolidWorks starts the add-in here: it keeps the application and cookie, registers the
+    ''' add-in for callbacks, checks the version and builds the menus. Outside the allowed
+    ''' versions the add-in is not loaded.
+    ''' </summary>
+    Public Function ConnectToSW(ByVal ThisSW As Object, ByVal Cookie As Integer) As Boolean Implements SolidWorks.Interop.swpublished.SwAddin.ConnectToSW
+        _swApp = CType(ThisSW, SldWorks)
+        addinID = Cookie
+        _swApp.SetAddinCallbackInfo2(0, Me, addinID)
+        iCmdMgr = _swApp.GetCommandManager(addinID)
+        PrepareAppDomainAndCallSolrotiaFramework()
+        If Not _versionOk Then Return False
+        _ms = MacroSheetMain.GetInstance()
+        _ms.SwApp = _swApp
+        AddCommandMgr()
+        Return True
     End Function
 
     Public Function DisconnectFromSW() As Boolean Implements SolidWorks.Interop.swpublished.SwAddin.DisconnectFromSW
@@ -393,6 +411,10 @@ Partial Public Class SwAddin
         If f.Exists Then
             Process.Start(f.FullName)
         End If
+    End Sub
+
+    Public Sub ShowAddinInfo()
+        Common.About.Show(_title, _description, _version, _copyright, _produktname, _trademark, Common.About.Html.StandardHtml(Common.AboutHtml.StandardHtmlType.EmptyBopdy), _ms.License, Thread.CurrentThread.CurrentUICulture, Me)
     End Sub
 
     Public Sub ShowRegisterTestWindow()

@@ -52,6 +52,12 @@ Namespace SolidWorks.Interop.sldworks
             Return True
         End Function
 
+        Friend ReadOnly SelectedObjects As New List(Of Object)
+
+        Public Sub ClearSelection2(ByVal all As Boolean)
+            SelectedObjects.Clear()
+        End Sub
+
         Public Function ForceRebuild() As Boolean
             RebuildCount += 1
             Return True
@@ -87,9 +93,75 @@ Namespace SolidWorks.Interop.sldworks
     Public Class AssemblyDoc
         Inherits ModelDoc2
 
+        Private ReadOnly _components As New List(Of Component2)
+
         Public Sub New(ByVal title As String)
             MyBase.New(swDocumentTypes_e.swDocASSEMBLY, title)
         End Sub
+
+        Public Function GetComponents(ByVal toplevelOnly As Boolean) As Object
+            Return _components.ToArray()
+        End Function
+
+        ''' <summary>
+        ''' Inserts a component of that file, named after the file with its instance number
+        ''' (stand-in).
+        ''' </summary>
+        Public Function AddComponent(ByVal fileName As String) As Component2
+            Dim component As New Component2(Me)
+            component.Load(fileName)
+            _components.Add(component)
+            Return component
+        End Function
+
+        Friend Function InstanceName(ByVal fileName As String) As String
+            Dim baseName As String = IO.Path.GetFileNameWithoutExtension(fileName)
+            Dim number As Integer = 1
+            Do While _components.Any(Function(c) c.Name2 = baseName & "-" & number)
+                number += 1
+            Loop
+            Return baseName & "-" & number
+        End Function
+
+        ''' <summary>
+        ''' Replaces the selected components with the given file.
+        ''' </summary>
+        Public Function ReplaceComponents2(ByVal fileName As String, ByVal configName As String, ByVal replaceAllInstance As Boolean, ByVal useConfigChoice As Integer, ByVal reAttachMates As Boolean) As Boolean
+            Dim selected = SelectedObjects.OfType(Of Component2)().ToList()
+            If selected.Count = 0 OrElse Not IO.File.Exists(fileName) Then Return False
+            For Each component In selected
+                component.Load(fileName)
+            Next
+            Return True
+        End Function
+    End Class
+
+    Public Class Component2
+
+        Private ReadOnly _assembly As AssemblyDoc
+        Private _path As String
+
+        Public Property Name2 As String
+
+        Friend Sub New(ByVal assembly As AssemblyDoc)
+            _assembly = assembly
+        End Sub
+
+        Friend Sub Load(ByVal fileName As String)
+            Name2 = Nothing
+            Name2 = _assembly.InstanceName(fileName)
+            _path = fileName
+        End Sub
+
+        Public Function GetPathName() As String
+            Return _path
+        End Function
+
+        Public Function Select4(ByVal append As Boolean, ByVal data As Object, ByVal showPopup As Boolean) As Boolean
+            If Not append Then _assembly.ClearSelection2(True)
+            _assembly.SelectedObjects.Add(Me)
+            Return True
+        End Function
     End Class
 
     Public Class DrawingDoc

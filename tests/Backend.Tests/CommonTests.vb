@@ -64,12 +64,7 @@ Public Class LicenseTests
     Private ReadOnly _server As Net.HttpListener
 
     Public Sub New()
-        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        probe.Start()
-        Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-        probe.Stop()
-        _server = LicenseServerStandIn.LicenseServer.Start(port)
-        SOLROTIA.FrameWork.Common.My.MySettings.Default.Item("LicenseServer") = $"http://127.0.0.1:{port}/"
+        _server = StartLicenseServer()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -31,4 +31,13 @@ Friend Module Dialogs
         Return CStr(form.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form))
     End Function
 
+    Public Function StartLicenseServer() As Net.HttpListener
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        SOLROTIA.FrameWork.Common.My.MySettings.Default.Item("LicenseServer") = $"http://127.0.0.1:{port}/"
+        Return LicenseServerStandIn.LicenseServer.Start(port)
+    End Function
+
 End Module

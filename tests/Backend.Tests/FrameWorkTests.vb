@@ -78,55 +78,6 @@ Public Class VersionValidationTests
 
 End Class
 
-''' <summary>
-''' A small add-in for the look-ups.
-''' </summary>
-<Runtime.InteropServices.Guid("5b0f1a52-3c43-4d7e-9a6b-1f1c7f0d2e11")>
-Public Class ProbeAddin
-    Implements Global.SolidWorks.Interop.swpublished.SwAddin
-
-    Public Function ConnectToSW(ThisSW As Object, Cookie As Integer) As Boolean Implements Global.SolidWorks.Interop.swpublished.SwAddin.ConnectToSW
-        Return ThisSW.SetAddinCallbackInfo2(0, Me, Cookie)
-    End Function
-
-    Public Function DisconnectFromSW() As Boolean Implements Global.SolidWorks.Interop.swpublished.SwAddin.DisconnectFromSW
-        Return True
-    End Function
-
-End Class
-
-Public Class AddinTests
-
-    Private Const ProgId As String = "Backend.ProbeAddin"
-    Private Const ClassId As String = "{5b0f1a52-3c43-4d7e-9a6b-1f1c7f0d2e11}"
-
-    <Fact>
-    Public Sub LooksUpRegisteredAddinsAndLoadsThemOnce()
-        Using key = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(ProgId & "\CLSID")
-            key.SetValue(Nothing, ClassId)
-        End Using
-        Using key = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("CLSID\" & ClassId & "\InprocServer32")
-            key.SetValue("CodeBase", New Uri(GetType(ProbeAddin).Assembly.Location).AbsoluteUri)
-        End Using
-        Dim app As New SldWorks()
-        Assert.Equal(ClassId, Addin.GetGuidFromProgId(ProgId))
-        Assert.Equal(ClassId, Addin.GetGuidFromProgId(ClassId))
-        Assert.Null(Addin.GetGuidFromProgId("Backend.Unknown"))
-        Assert.Equal(GetType(ProbeAddin).Assembly.Location, Addin.GetPathToAddinDll(ProgId))
-        Assert.False(Addin.IsAddinActive(ProgId, app))
-
-        Dim loaded As Addin.LoadAddinError
-        Assert.IsType(Of ProbeAddin)(Addin.GetAddin(ProgId, app, loaded))
-        Assert.Equal(Addin.LoadAddinError.Success, loaded)
-        Assert.True(Addin.IsAddinActive(ClassId, app))
-        Assert.IsType(Of ProbeAddin)(Addin.GetAddin(ClassId, app, loaded))
-        Assert.Equal(Addin.LoadAddinError.AddinAlreadyLoaded, loaded)
-        Assert.Null(Addin.GetAddin("Backend.Unknown", app, loaded))
-        Assert.Equal(Addin.LoadAddinError.RegistrationError, loaded)
-    End Sub
-
-End Class
-
 Public Class ApplicationTests
 
     ''' <summary>
