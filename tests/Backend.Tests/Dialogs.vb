@@ -20,8 +20,11 @@ Friend Module Dialogs
         timer.Start()
     End Sub
 
+    ''' <summary>
+    ''' The control of that name, or for a message box's buttons, of that text.
+    ''' </summary>
     Public Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
-        Return CType(form.Controls.Find(name, True).First(), T)
+        Return CType(form.Controls.Find(name, True).Concat(form.Controls.OfType(Of T)().Where(Function(c) c.Text.Replace("&", "") = name)).First(), T)
     End Function
 
     ''' <summary>

@@ -32,7 +32,7 @@ Namespace SOLROTIATools
         Private ReadOnly _integratedSecurity As Boolean
 
         ''' <summary>
-        ''' Never assigned, not even in the constructor, so it always holds False.
+        ''' Never assigned, not even in the constructor, so it always holds False: connections are not pooled.
         ''' </summary>
         Private ReadOnly _pooling As Boolean
 
@@ -72,8 +72,8 @@ Namespace SOLROTIATools
         ''' <param name="returnError">Контейнер для ошибок</param>
         ''' <returns>Результат выполнения, с контейнером ошибок</returns>
         Public Function CreateDatabase(ByRef returnError As Exception) As Boolean
-            ' Always reports success and leaves returnError unchanged.
-            Return True
+            If ConnectMaster(returnError) <> ConnectResult.Ok Then Return False
+            Return Execute("CREATE DATABASE " & QuoteName(_database), returnError) <> Failed
         End Function
 
         ''' <summary>
@@ -82,8 +82,8 @@ Namespace SOLROTIATools
         ''' <param name="returnError">Контейнер для ошибок</param>
         ''' <returns>Результат выполнения, с контейнером ошибок</returns>
         Public Function DropDatabase(ByRef returnError As Exception) As Boolean
-            ' Always reports success and leaves returnError unchanged.
-            Return True
+            If ConnectMaster(returnError) <> ConnectResult.Ok Then Return False
+            Return Execute("DROP DATABASE " & QuoteName(_database), returnError) <> Failed
         End Function
 
         ''' <summary>
@@ -91,9 +91,10 @@ Namespace SOLROTIATools
         ''' </summary>
         ''' <param name="returnError">Контейнер для ошибок</param>
         Public Function GetDatabaseList(ByRef returnError As Exception) As List(Of String)
-            ' Returns Nothing rather than an empty list, so callers must check for Nothing before
-            ' iterating.
-            Return Nothing
+            If ConnectMaster(returnError) <> ConnectResult.Ok Then Return Nothing
+            Dim table As DataTable = Read("SELECT name FROM sys.databases ORDER BY name", returnError)
+            If table Is Nothing Then Return Nothing
+            Return table.Rows.Cast(Of DataRow)().Select(Function(row) CStr(row(0))).ToList()
         End Function
 
         ''' <summary>
@@ -102,9 +103,22 @@ Namespace SOLROTIATools
         ''' <param name="countTry">количество попыток</param>
         ''' <returns>Результат</returns>
         Public Function TestConnect(countTry As Integer) As Boolean
-            ' Returns True for any countTry, including zero or negative values.
-            Return True
+            For attempt As Integer = 1 To countTry
+                Dim tryError As Exception = Nothing
+                If (_connection IsNot Nothing OrElse ConnectMaster(tryError) = ConnectResult.Ok) AndAlso Count("SELECT 1", tryError) = 1 Then Return True
+            Next
+            Return False
         End Function
+
+        ''' <summary>
+        ''' What Execute gives when the command fails.
+        ''' </summary>
+        Friend Const Failed As Integer = -2
+
+        ''' <summary>
+        ''' The table that keeps each tool's table version.
+        ''' </summary>
+        Friend Const VersionTable As String = "SolrotiaVersion"
 
         ''' <summary>
         ''' Ok is 0, so an uninitialised or Nothing value of this type reads as Ok.
@@ -120,16 +134,33 @@ Namespace SOLROTIATools
         ''' </summary>
         ''' <returns>Проверка на наличие таблиц</returns>
         Public Function CheckTables(tools As List(Of ITablesCheck), ByRef returnError As Exception) As CheckTableResult
-            ' Nothing converts to the zero member of the enum, so this always returns Ok whatever
-            ' the tools list holds, and returnError is left untouched.
-            Return Nothing
+            ' A tool whose main tables are missing makes the whole check fail.
+            For Each tool As ITablesCheck In tools
+                Dim checkError As Exception = Nothing
+                If Not tool.MainTablesExists(Me, checkError) Then
+                    If checkError Is Nothing Then Return CheckTableResult.MainTablesNotExists
+                    returnError = checkError
+                    Return CheckTableResult.UnknownError
+                End If
+            Next
+            Return CheckTableResult.Ok
         End Function
 
         ''' <summary>
         ''' Создание/Обновление буфера таблиц
         ''' </summary>
         Public Function CreateOrUpdateTables(tools As List(Of ITablesCheck), ByRef returnError As Exception) As Boolean
-            ' Always True; neither the tools list nor returnError is touched.
+            ' Each tool's tables are brought from the version kept in the database to the newest.
+            For Each tool As ITablesCheck In tools
+                Dim toolError As Exception = Nothing
+                Dim version As Version = GetVersion(tool, True, toolError)
+                Dim reached As Version = If(toolError Is Nothing, tool.TableCheck(Me, version, toolError), Nothing)
+                If reached IsNot Nothing AndAlso toolError Is Nothing Then UpdateVersion(tool, reached, toolError)
+                If toolError IsNot Nothing OrElse reached Is Nothing Then
+                    returnError = toolError
+                    Return False
+                End If
+            Next
             Return True
         End Function
 
@@ -137,15 +168,22 @@ Namespace SOLROTIATools
         ''' Получение версии
         ''' </summary>
         Public Function GetVersion(tool As ITablesCheck, autoCreate As Boolean, ByRef returnError As Exception) As Version
-            ' Always Nothing, whatever autoCreate is set to.
-            Return Nothing
+            ' The version table is made where autoCreate is set; Nothing where the tool has no version yet.
+            If Not TablesExists(New List(Of String) From {VersionTable}, returnError) Then
+                If Not autoCreate OrElse Execute("CREATE TABLE " & QuoteName(VersionTable) & " ([Tool] NVARCHAR(50) NOT NULL PRIMARY KEY, [Version] NVARCHAR(50) NOT NULL)", returnError) = Failed Then Return Nothing
+            End If
+            Dim table As DataTable = Read("SELECT [Version] FROM " & QuoteName(VersionTable) & " WHERE [Tool] = @tool", returnError, New SqlParameter("@tool", tool.Tool.ToString()))
+            If table Is Nothing OrElse table.Rows.Count = 0 Then Return Nothing
+            Return Version.Parse(CStr(table.Rows(0)(0)))
         End Function
 
         ''' <summary>
         ''' Обновление версии
         ''' </summary>
         Private Sub UpdateVersion(item As ITablesCheck, version As Version, ByRef returnError As Exception)
-
+            Dim tool As New SqlParameter("@tool", item.Tool.ToString())
+            If Execute("DELETE FROM " & QuoteName(VersionTable) & " WHERE [Tool] = @tool", returnError, tool) = Failed Then Return
+            Execute("INSERT INTO " & QuoteName(VersionTable) & " ([Tool], [Version]) VALUES (@tool, @version)", returnError, New SqlParameter("@tool", item.Tool.ToString()), New SqlParameter("@version", version.ToString()))
         End Sub
 
         ''' <summary>
@@ -159,15 +197,16 @@ Namespace SOLROTIATools
         End Enum
 
         Public Function ConnectDatabase(ByRef returnError As Exception) As ConnectResult
-            ' Nothing becomes ConnectResult.Ok here, so callers always see success and the
-            ' connection field is not changed.
-            Return Nothing
+            If OpenConnection(GetConnectionString(True), returnError) Then Return ConnectResult.Ok
+            ' SQL Server answers 4060 when the database of the login can't be opened.
+            Dim sqlError = TryCast(returnError, SqlException)
+            If sqlError Is Nothing Then Return ConnectResult.UnknownError
+            Return If(sqlError.Number = 4060, ConnectResult.DatabaseNotExists, ConnectResult.ConnectionError)
         End Function
 
         Public Function ConnectMaster(ByRef returnError As Exception) As ConnectResult
-            ' As in ConnectDatabase, this always yields Ok because Nothing maps to the zero
-            ' member.
-            Return Nothing
+            If OpenConnection(GetConnectionString(False), returnError) Then Return ConnectResult.Ok
+            Return If(TypeOf returnError Is SqlException, ConnectResult.ConnectionError, ConnectResult.UnknownError)
         End Function
 
         ''' <summary>
@@ -175,15 +214,29 @@ Namespace SOLROTIATools
         ''' </summary>
         ''' <returns>Строка подключения</returns>
         Private Function GetConnectionString(database As Boolean) As String
-            ' Returns Nothing for both values of the flag.
-            Return Nothing
+            ' With database False the connection goes to master.
+            Dim builder As New SqlConnectionStringBuilder With {.DataSource = _server, .InitialCatalog = If(database, _database, "master"), .IntegratedSecurity = _integratedSecurity, .Pooling = _pooling, .ConnectRetryCount = 0}
+            If Not _integratedSecurity Then
+                builder.UserID = _user
+                builder.Password = _password
+            End If
+            Return builder.ConnectionString
         End Function
 
         ''' <summary>
         ''' Метод для проверки подключения
         ''' </summary>
         Private Function OpenConnection(connectionString As String, ByRef returnError As Exception) As Boolean
-            Return True
+            If _connection IsNot Nothing Then _connection.Dispose()
+            _connection = New SqlConnection(connectionString)
+            Try
+                _connection.Open()
+                Return True
+            Catch ex As Exception
+                _connection = Nothing
+                returnError = ex
+                Return False
+            End Try
         End Function
 
         ''' <summary>
@@ -193,7 +246,11 @@ Namespace SOLROTIATools
         ''' <param name="returnError">Контейнер ошибок</param>
         ''' <returns>Только если все указанные таблицы существуют вернется true</returns>
         Public Function TablesExists(tables As List(Of String), ByRef returnError As Exception) As Boolean
-            ' True even for an empty or Nothing list.
+            ' True for an empty or Nothing list.
+            If tables Is Nothing Then Return True
+            For Each table As String In tables
+                If Count("SELECT COUNT(*) FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @table", returnError, New SqlParameter("@table", table)) = 0 Then Return False
+            Next
             Return True
         End Function
 
@@ -203,9 +260,19 @@ Namespace SOLROTIATools
         ''' <param name="command">SQL выборка</param>
         ''' <param name="returnError">Контейнер для ошибок</param>
         ''' <returns>Результат</returns>
-        Public Function Read(command As String, ByRef returnError As Exception) As DataTable
-            ' Returns Nothing, not an empty DataTable.
-            Return Nothing
+        Public Function Read(command As String, ByRef returnError As Exception, ParamArray parameters() As SqlParameter) As DataTable
+            ' Nothing when the command fails.
+            Try
+                Dim table As New DataTable()
+                Using adapter As New SqlDataAdapter(CreateCommand(command, parameters))
+                    adapter.Fill(table)
+                End Using
+                Return table
+            Catch ex As Exception
+                SetException("Read", ex, command)
+                returnError = ex
+                Return Nothing
+            End Try
         End Function
 
         ''' <summary>
@@ -214,9 +281,17 @@ Namespace SOLROTIATools
         ''' <param name="command">SQL запрос</param>
         ''' <param name="returnError">Контейнер для ошибок</param>
         ''' <returns>Количество измененных строк</returns>
-        Public Function Execute(command As String, ByRef returnError As Exception) As Integer
-            ' Always 0, so no affected rows are reported.
-            Return 0
+        Public Function Execute(command As String, ByRef returnError As Exception, ParamArray parameters() As SqlParameter) As Integer
+            ' Failed (-2) when the command fails; -1 for a command that changes no rows.
+            Try
+                Using sqlCommand As SqlCommand = CreateCommand(command, parameters)
+                    Return sqlCommand.ExecuteNonQuery()
+                End Using
+            Catch ex As Exception
+                SetException("Execute", ex, command)
+                returnError = ex
+                Return Failed
+            End Try
         End Function
 
         ''' <summary>
@@ -225,9 +300,18 @@ Namespace SOLROTIATools
         ''' <param name="command">SQL выборки</param>
         ''' <param name="returnError">Контейнер для ошибок</param>
         ''' <returns>количество записей</returns>
-        Public Function Count(command As String, ByRef returnError As Exception) As Integer
-            ' Always 0, whatever the query.
-            Return 0
+        Public Function Count(command As String, ByRef returnError As Exception, ParamArray parameters() As SqlParameter) As Integer
+            ' The first value of the first row; 0 when there is none or the command fails.
+            Try
+                Using sqlCommand As SqlCommand = CreateCommand(command, parameters)
+                    Dim value As Object = sqlCommand.ExecuteScalar()
+                    Return If(value Is Nothing OrElse IsDBNull(value), 0, CInt(value))
+                End Using
+            Catch ex As Exception
+                SetException("Count", ex, command)
+                returnError = ex
+                Return 0
+            End Try
         End Function
 
         ''' <summary>
@@ -238,7 +322,7 @@ Namespace SOLROTIATools
         ''' <param name="returnError">Контейнер ошибок</param>
         ''' <returns>длина</returns>
         Public Function GetFieldLength(table As String, field As String, ByRef returnError As Exception) As Integer
-            Return 0
+            Return Count("SELECT CHARACTER_MAXIMUM_LENGTH FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_NAME = @table AND COLUMN_NAME = @field", returnError, New SqlParameter("@table", table), New SqlParameter("@field", field))
         End Function
 
         ''' <summary>
@@ -246,7 +330,7 @@ Namespace SOLROTIATools
         ''' </summary>
         ''' <param name="message">Сообщение об ошибке</param>
         Private Sub SetErrorText(message As String)
-
+            Trace.WriteLine(message, "SqlUtil")
         End Sub
 
         ''' <summary>
@@ -254,8 +338,21 @@ Namespace SOLROTIATools
         ''' </summary>
         ''' <param name="result">Результат выполнения SQL запроса</param>
         Private Sub SetException(result As String, errProvider As Exception, sql As String)
-
+            SetErrorText(result & ": " & errProvider.Message & " (" & sql & ")")
         End Sub
+
+        Private Function CreateCommand(command As String, parameters As SqlParameter()) As SqlCommand
+            Dim sqlCommand As New SqlCommand(command, _connection)
+            sqlCommand.Parameters.AddRange(parameters)
+            Return sqlCommand
+        End Function
+
+        ''' <summary>
+        ''' A name quoted as SQL Server quotes it, for names that can't be parameters.
+        ''' </summary>
+        Friend Shared Function QuoteName(name As String) As String
+            Return "[" & name.Replace("]", "]]") & "]"
+        End Function
     End Class
 
 End Namespace

@@ -8,24 +8,27 @@ Namespace SOLROTIATools.Tablescheck
    Friend Class BomViewer
       Implements ITablesCheck
 
-      Private _solrotiaSettingsName As String
+      Private _solrotiaSettingsName As String = "BomViewer"
       ''' <summary>
       ''' Typed as the SolrotiaTool flags enum, so one value can name a single tool or several
       ''' combined.
       ''' </summary>
-      Private _tool As Database.SolrotiaTool
+      Private _tool As Database.SolrotiaTool = Database.SolrotiaTool.BomViewer
+
+      Private Const MainTable As String = "BomViewer"
+      Private Shared ReadOnly Newest As New Version(1, 0, 0)
 
 #Region "Properties"
     Public ReadOnly Property SolrotiaSettingsName() As String Implements Tablescheck.ITablesCheck.SolrotiaSettingsName
       Get
-        Return Nothing
+        Return _solrotiaSettingsName
       End Get
     End Property
 
 
     Public ReadOnly Property Tool() As Database.SolrotiaTool Implements Tablescheck.ITablesCheck.Tool
       Get
-        Return Nothing
+        Return _tool
       End Get
     End Property
 #End Region
@@ -33,12 +36,16 @@ Namespace SOLROTIATools.Tablescheck
 #Region "Methods"
 
     Public Function MainTablesExists(sqlUtil As SqlUtil, ByRef returnError As Exception) As Boolean Implements Tablescheck.ITablesCheck.MainTablesExists
-      Return True
+      Return sqlUtil.TablesExists(New List(Of String) From {MainTable}, returnError)
     End Function
 
 
     Public Function TableCheck(sqlUtil As SqlUtil, version As Version, ByRef returnError As Exception) As Version Implements Tablescheck.ITablesCheck.TableCheck
-        Return Nothing
+        ' Version 1.0.0 brings the main table.
+        If version Is Nothing OrElse version < Newest Then
+            If sqlUtil.Execute("CREATE TABLE " & SqlUtil.QuoteName(MainTable) & " ([Id] INT NOT NULL PRIMARY KEY, [Name] NVARCHAR(255) NOT NULL)", returnError) = SqlUtil.Failed Then Return Nothing
+        End If
+        Return Newest
          End Function
 #End Region
    End Class

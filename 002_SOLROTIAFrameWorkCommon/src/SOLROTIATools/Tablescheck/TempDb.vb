@@ -10,26 +10,28 @@ Namespace SOLROTIATools.Tablescheck
         ''' <summary>
         ''' Type of Target Db
         ''' </summary>
-        Private _solrotiaSettingsName As String
+        Private _solrotiaSettingsName As String = "TempDb"
 
         ''' <summary>
         ''' Type of Target Db
         ''' </summary>
         Public ReadOnly Property SolrotiaSettingsName As String Implements ITablesCheck.SolrotiaSettingsName
             Get
+                Return _solrotiaSettingsName
             End Get
         End Property
 
         ''' <summary>
         ''' Type of Tools
         ''' </summary>
-        Private _tooltype As Database.SolrotiaTool
+        Private _tooltype As Database.SolrotiaTool = Database.SolrotiaTool.TempDb
 
         ''' <summary>
         ''' Type of Tools
         ''' </summary>
         Public ReadOnly Property Tool As Database.SolrotiaTool Implements ITablesCheck.Tool
             Get
+                Return _tooltype
             End Get
         End Property
 
@@ -43,10 +45,10 @@ Namespace SOLROTIATools.Tablescheck
         End Function
 
         ''' <summary>
-        ''' Always returns Nothing for any version passed, and creates or alters no table.
+        ''' Creates or alters no table: the version reached is the one given, 1.0.0 where none is.
         ''' </summary>
         Public Function TableCheck(ByVal sqlUtil As SqlUtil, ByVal version As System.Version, ByRef returnError As System.Exception) As System.Version Implements ITablesCheck.TableCheck
-            Return Nothing
+            Return If(version, New Version(1, 0, 0))
         End Function
     End Class
 End Namespace
