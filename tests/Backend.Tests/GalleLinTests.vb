@@ -173,10 +173,29 @@ Public Class GalleLinTests
         Assert.Equal("pl", LocalSettings.Load().Language)
     End Sub
 
+    ''' <summary>
+    ''' Under Mono, with no viewer registered, the manual is started as a program: this one
+    ''' leaves a mark when it is opened.
+    ''' </summary>
     <Fact>
-    Public Sub HelpWithoutManualDoesNothing()
+    Public Sub HelpOpensTheManualBesideTheAddinWhereThereIsOne()
         Connect()
+        Dim manual = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(SwAddin).Assembly.Location), "Manual.pdf")
+        Dim mark = manual & ".opened"
         _addin.ShowHelp()
+        IO.File.WriteAllText(manual, "#!/bin/sh" & vbLf & "touch """ & mark & """" & vbLf)
+        Process.Start("chmod", "+x """ & manual & """").WaitForExit()
+        Try
+            _addin.ShowHelp()
+            For attempt = 1 To 50
+                If IO.File.Exists(mark) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Assert.True(IO.File.Exists(mark))
+        Finally
+            IO.File.Delete(manual)
+            IO.File.Delete(mark)
+        End Try
     End Sub
 
     <Fact>
