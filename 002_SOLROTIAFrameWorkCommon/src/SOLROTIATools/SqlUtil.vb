@@ -353,6 +353,18 @@ Namespace SOLROTIATools
         Friend Shared Function QuoteName(name As String) As String
             Return "[" & name.Replace("]", "]]") & "]"
         End Function
+
+        ''' <summary>
+        ''' The table check of a tool with one plain main table (Id, Name): version 1.0.0 brings the
+        ''' table. Gives the version reached, or Nothing when the table can't be created.
+        ''' </summary>
+        Friend Function PlainTableCheck(table As String, version As Version, ByRef returnError As Exception) As Version
+            Dim newest As New Version(1, 0, 0)
+            If version Is Nothing OrElse version < newest Then
+                If Execute("CREATE TABLE " & QuoteName(table) & " ([Id] INT NOT NULL PRIMARY KEY, [Name] NVARCHAR(255) NOT NULL)", returnError) = Failed Then Return Nothing
+            End If
+            Return newest
+        End Function
     End Class
 
 End Namespace

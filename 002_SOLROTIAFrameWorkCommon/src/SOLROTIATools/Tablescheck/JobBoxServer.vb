@@ -16,7 +16,6 @@ Namespace SOLROTIATools.Tablescheck
       Private _tool As Database.SolrotiaTool = Database.SolrotiaTool.JobBoxServer
 
       Private Const MainTable As String = "JobBoxServer"
-      Private Shared ReadOnly Newest As New Version(1, 0, 0)
 
 #Region "Properties"
     Public ReadOnly Property SolrotiaSettingsName() As String Implements Tablescheck.ITablesCheck.SolrotiaSettingsName
@@ -42,11 +41,7 @@ Namespace SOLROTIATools.Tablescheck
 
 
     Public Function TableCheck(sqlUtil As SqlUtil, version As Version, ByRef returnError As Exception) As Version Implements Tablescheck.ITablesCheck.TableCheck
-        ' Version 1.0.0 brings the main table.
-        If version Is Nothing OrElse version < Newest Then
-            If sqlUtil.Execute("CREATE TABLE " & SqlUtil.QuoteName(MainTable) & " ([Id] INT NOT NULL PRIMARY KEY, [Name] NVARCHAR(255) NOT NULL)", returnError) = SqlUtil.Failed Then Return Nothing
-        End If
-        Return Newest
+        Return sqlUtil.PlainTableCheck(MainTable, version, returnError)
          End Function
 #End Region
    End Class
