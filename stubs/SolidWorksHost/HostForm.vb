@@ -112,8 +112,19 @@ Public Class HostForm
     End Sub
 
     Private Shared Sub Run()
+        ' Mono's settings provider reads the entry assembly's configuration file, which this
+        ' domain has not; its hook for hosts points it at the domain's own, the host's App.config.
+        GetType(Uri).Assembly.GetType("System.Configuration.CustomizableFileSettingsProvider").GetField("webConfigurationFileMapType", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, GetType(DomainConfigurationFileMap))
         LicenseServerStandIn.LicenseServer.Start(8089)
         Application.Run(New HostForm())
     End Sub
+
+    Private Class DomainConfigurationFileMap
+        Inherits System.Configuration.ConfigurationFileMap
+
+        Public Sub New()
+            MyBase.New(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile)
+        End Sub
+    End Class
 
 End Class
