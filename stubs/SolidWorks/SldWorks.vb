@@ -1,6 +1,6 @@
 ' Stand-in for the SolidWorks application (SolidWorks.Interop.sldworks): a plain in-memory
-' application, made by CreateObject("SldWorks.Application"). Shown, it runs a child process
-' named SLDWORKS that stands for SolidWorks' own process.
+' application, made by CreateObject("SldWorks.Application") or ("SldWorks.Application.33"). Shown,
+' it runs a child process named SLDWORKS that stands for SolidWorks' own process.
 Imports System.Runtime.InteropServices
 Imports SolidWorks.Interop.swconst
 
@@ -134,6 +134,15 @@ Namespace SolidWorks.Interop.sldworks
 
 #End Region
 
+    End Class
+
+    ''' <summary>
+    ''' The same application under the versioned ProgId of its revision, which an installed
+    ''' SolidWorks answers as well as the plain one.
+    ''' </summary>
+    <ProgId("SldWorks.Application.33")>
+    Public Class SldWorksVersioned
+        Inherits SldWorks
     End Class
 
 End Namespace

@@ -107,6 +107,10 @@ Public Class ApplicationTests
         Assert.False(Running(id))
         Threading.Thread.Sleep(200)
         Assert.False(Running(child.Id))
+        Dim versioned = CType(Application.Start(33), SldWorks)
+        Assert.Equal("33.1.0", versioned.RevisionNumber())
+        SubprocessOf(versioned)
+        Assert.True(Application.StopSingleSwx(versioned, 5, True))
         Assert.Null(Application.Start(99))
     End Sub
 
