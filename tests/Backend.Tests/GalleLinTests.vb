@@ -24,6 +24,8 @@ Public Class GalleLinTests
     Public Sub Dispose() Implements IDisposable.Dispose
         MacroSheetMain.GetInstance().DestroyInstance()
         IO.File.Delete(LocalSettings.FilePath)
+        Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree("GalleLin.SwAddin", False)
+        Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree("CLSID\" & ClassId, False)
         Threading.Thread.CurrentThread.CurrentUICulture = _culture
     End Sub
 
