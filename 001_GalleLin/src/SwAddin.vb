@@ -264,18 +264,12 @@ Partial Public Class SwAddin
         ' Check if the IDs have changed
         Dim registryIDs As Object = Nothing
         Dim getDataResult As Boolean = iCmdMgr.GetGroupDataFromRegistry(mainCmdGroupID, registryIDs)
-        Dim knownIDs As Integer() = New Integer() {mainItemID0, mainItemID1}
+        ' The IDs of the items the main group gets below; admin and options only for an admin.
+        Dim knownIDs As Integer() = If(_ms.Settings.LocalSettings.IsAdmin, New Integer() {mainItemID0, mainItemID1, mainItemID2, mainItemID3, mainItemID4, mainItemID5}, New Integer() {mainItemID0, mainItemID2, mainItemID4, mainItemID5})
         ' CType runs only when registry data was found, because AndAlso skips it otherwise. A
         ' mismatch makes CreateCommandGroup2 discard the stored toolbar layout for this group.
         If getDataResult AndAlso Not CompareIDs(CType(registryIDs, Integer()), knownIDs) Then
             ignorePrevious = True
-        End If
-
-        ' Command group baue
-        cmdGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupID, My.Resources.Language.Menu, My.Resources.Language.Menu, My.Resources.Language.MenuHint, 5, ignorePrevious, Zaehler)
-
-        If (cmdGroup Is Nothing Or thisAssembly Is Nothing) Then
-            Throw New NullReferenceException
         End If
 
         Dim menuToolbarOption As Integer
@@ -297,6 +291,13 @@ Partial Public Class SwAddin
         Catch ex As Exception
             System.IO.File.AppendAllText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "SOLROTIA Software", "MacroSheet", "Start.txt"), "32" & vbCrLf & ex.ToString() & vbCrLf)
         End Try
+
+        ' Command group baue
+        cmdGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupID, My.Resources.Language.Menu, My.Resources.Language.Menu, My.Resources.Language.MenuHint, 5, ignorePrevious, Zaehler)
+
+        If (cmdGroup Is Nothing Or thisAssembly Is Nothing) Then
+            Throw New NullReferenceException
+        End If
 
         ' Read again after the culture change so the hint follows the chosen language.
         _description = My.Resources.Language.MenuHint
@@ -485,6 +486,7 @@ Partial Public Class SwAddin
             Dim culture As System.Globalization.CultureInfo = New System.Globalization.CultureInfo(_ms.Settings.LocalSettings.Language)
             System.Threading.Thread.CurrentThread.CurrentUICulture = culture
             Dim workerThread As System.Threading.Thread = New System.Threading.Thread(AddressOf Refresh)
+            workerThread.CurrentUICulture = culture
             ' The worker runs in a single-threaded apartment and Join blocks the caller until it
             ' ends, so the call finishes before CommandInProgress is restored.
             workerThread.SetApartmentState(System.Threading.ApartmentState.STA)
@@ -509,6 +511,7 @@ Partial Public Class SwAddin
             Dim culture As System.Globalization.CultureInfo = New System.Globalization.CultureInfo(_ms.Settings.LocalSettings.Language)
             System.Threading.Thread.CurrentThread.CurrentUICulture = culture
             Dim workerThread As System.Threading.Thread = New System.Threading.Thread(AddressOf ReplaceComps)
+            workerThread.CurrentUICulture = culture
             workerThread.SetApartmentState(System.Threading.ApartmentState.STA)
             workerThread.Start(_ms)
             workerThread.Join()
