@@ -7,7 +7,7 @@ Friend Module Apps
     ''' Opens the system's mail program with the given mailto address.
     ''' </summary>
     Public Sub gf_Mail(ByVal mailTo As String)
-        Process.Start(mailTo)
+        Process.Start(mailTo)?.Dispose()
     End Sub
 
     ''' <summary>
@@ -15,7 +15,7 @@ Friend Module Apps
     ''' </summary>
     Public Function gf_WWWUrlAufrufen(ByVal url As String) As Boolean
         Try
-            Process.Start(url)
+            Process.Start(url)?.Dispose()
             Return True
         Catch ex As Exception
             Return False

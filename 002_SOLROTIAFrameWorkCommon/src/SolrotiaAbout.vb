@@ -102,13 +102,13 @@ Friend NotInheritable Class SolrotiaAbout
     Private Sub lblEMail_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblEMail.LinkClicked
         ' The mailto: prefix lets the shell hand the address to the default mail program, which
         ' relies on StartProcess keeping the default UseShellExecute.
-        StartProcess("mailto:" & lblEMail.Text)
+        StartProcess("mailto:" & lblEMail.Text).Dispose()
     End Sub
 
     Private Sub WebsiteLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles WebsiteLabel.LinkClicked
         ' The label text is started as it stands, so it must be a URL the shell can open in the
         ' browser.
-        StartProcess(WebsiteLabel.Text)
+        StartProcess(WebsiteLabel.Text).Dispose()
     End Sub
 
     Private Function StartProcess(ByVal filename As String, Optional ByVal arguments As String = "", Optional ByVal workingDirectory As String = "", Optional ByVal windowStyle As ProcessWindowStyle = ProcessWindowStyle.Normal) As System.Diagnostics.Process
