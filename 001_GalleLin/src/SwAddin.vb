@@ -180,12 +180,13 @@ Partial Public Class SwAddin
         ' The year comes from the major part of the version string, e.g. "26.1.0" gives 1992 + 26
         ' = 2018.
         Dim installedYear As String = (1992 + CInt(Split(swxVersion, ".")(0))).ToString()
-        ' The last four characters of the enum name give the year, e.g. "Sw2018" gives "2018".
+        ' The last four characters of the enum name give the year, e.g. "SolidWorks2018" gives
+        ' "2018".
         Dim minSwxVersion As String = Right(MinimumAllowedSwxVersion.ToString(), 4)
         Dim maxSwxVersion As String = Right(MaximumAllowedSwxVersion.ToString(), 4)
 
-        ' Only Allowed and AllowedBeta return True; a beta shows a warning first, and both
-        ' rejected states show an error and return False.
+        ' Only an accepted version, beta or not, returns True; a beta shows a warning first, and
+        ' both rejected states show an error and return False.
         Select Case versionValidationState
             Case VersionNumberValidationStates.IsAcceptedVersion
                 resultValue = True
@@ -258,7 +259,7 @@ Partial Public Class SwAddin
 
         Dim cmdGroup As ICommandGroup
         Dim thisAssembly As Assembly = System.Reflection.Assembly.GetAssembly(Me.GetType())
-        Dim Zaehler As Integer = 0
+        Dim cmdGroupErr As Integer = 0
         Dim ignorePrevious As Boolean = False
 
         ' Check if the IDs have changed
@@ -293,7 +294,7 @@ Partial Public Class SwAddin
         End Try
 
         ' Command group baue
-        cmdGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupID, My.Resources.Language.Menu, My.Resources.Language.Menu, My.Resources.Language.MenuHint, 5, ignorePrevious, Zaehler)
+        cmdGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupID, My.Resources.Language.Menu, My.Resources.Language.Menu, My.Resources.Language.MenuHint, 5, ignorePrevious, cmdGroupErr)
 
         If (cmdGroup Is Nothing Or thisAssembly Is Nothing) Then
             Throw New NullReferenceException
@@ -339,7 +340,7 @@ Partial Public Class SwAddin
 
         ' The register group is menu-only, appends its item (-1) and always ignores a stored
         ' layout. Its ID must stay different from mainCmdGroupID.
-        Dim registerSubGroup As CommandGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupRegisterID, cmdGroup.Name + "\\" + My.Resources.Language.RegisterSubMenuTitle, My.Resources.Language.RegisterSubMenuTitle, My.Resources.Language.RegisterSubMenuTitle, -1, True, Zaehler)
+        Dim registerSubGroup As CommandGroup = iCmdMgr.CreateCommandGroup2(mainCmdGroupRegisterID, cmdGroup.Name + "\\" + My.Resources.Language.RegisterSubMenuTitle, My.Resources.Language.RegisterSubMenuTitle, My.Resources.Language.RegisterSubMenuTitle, -1, True, cmdGroupErr)
         registerSubGroup.AddCommandItem2(My.Resources.Language.RegisterFullVersion, -1, My.Resources.Language.RegisterFullVersionHint, My.Resources.Language.RegisterFullVersionHint, -1, "ShowRegisterFullWindow", "OptionsEnable", mainItemID7, menuOnlyOption)
         registerSubGroup.HasToolbar = False
         registerSubGroup.HasMenu = True
@@ -453,16 +454,16 @@ Partial Public Class SwAddin
 
         Dim swModel As ModelDoc2
         swModel = CType(_swApp.ActiveDoc, ModelDoc2)
-        Dim _enabled As Integer = CInt(VisStates.Disabled)
+        Dim enabled As Integer = CInt(VisStates.Disabled)
 
         If Not swModel Is Nothing Then
             Select Case swModel.GetType
                 Case swDocumentTypes_e.swDocASSEMBLY, swDocumentTypes_e.swDocPART
-                    _enabled = CInt(VisStates.Enabled)
+                    enabled = CInt(VisStates.Enabled)
             End Select
         End If
 
-        Return _enabled
+        Return enabled
     End Function
 
     Public Function OptionsEnable() As Integer
@@ -522,8 +523,8 @@ Partial Public Class SwAddin
         End Try
     End Sub
 
-    Private Sub ReplaceComps(macroSheetMain As MacroSheetMain)
-        macroSheetMain.ReplaceComponentsExternal()
+    Private Sub ReplaceComps(macroSheetAddin As MacroSheetMain)
+        macroSheetAddin.ReplaceComponentsExternal()
     End Sub
 
 #End Region
