@@ -45,8 +45,7 @@ Public Class Document
 
     Public Function GetFeatureNameList(topLevelOnly As Boolean, featureFilter As String) As List(Of String)
         Dim features = GetFeatureList(topLevelOnly, featureFilter)
-        Dim namelist = (From feat In features Select feat.Name).ToList()
-        Return namelist
+        Return (From feat In features Select feat.Name).ToList()
     End Function
 
     Public Function GetFeatureList(topLevelOnly As Boolean) As Feature()
@@ -57,20 +56,18 @@ Public Class Document
         Dim list As New List(Of Feature)
         Dim feat = SwModel.FirstFeature()
         Do While feat IsNot Nothing
-            Dim neFeat As Feature = feat
             ' An empty filter matches every feature; otherwise the type name must equal the
             ' filter.
             If (feat.GetTypeName2() = featureFilter) OrElse featureFilter = String.Empty Then
-                list.Add(neFeat)
+                list.Add(feat)
             End If
             ' Only one level of sub-features is visited. Each one is listed right after its
             ' parent.
             If Not topLevelOnly Then
                 Dim subFeat = feat.GetFirstSubFeature()
                 Do While subFeat IsNot Nothing
-                    Dim neSubFeat As Feature = subFeat
                     If (subFeat.GetTypeName2() = featureFilter) OrElse featureFilter = String.Empty Then
-                        list.Add(neSubFeat)
+                        list.Add(subFeat)
                     End If
                     subFeat = subFeat.GetNextSubFeature()
                 Loop
@@ -96,29 +93,27 @@ Public Class Document
 
     Public Function GetCenterOfMassTransformation() As MathTransform
         ''get original configuration name, then temporarily activate the model space configuration
-        Dim AssemConfig As Configuration = SwModel.ConfigurationManager.ActiveConfiguration
+        Dim originalConfig As Configuration = SwModel.ConfigurationManager.ActiveConfiguration
         ' Mass properties are read with the "Model" configuration active; the original
         ' configuration is restored before returning.
         SwModel.ShowConfiguration2("Model")
         SwModel.ForceRebuild()
         ''Get the center of mass for that configuration
-        Dim extension = SwModel.Extension
-        Dim massprops As Double() = extension.CreateMassProperty().CenterOfMass
+        Dim centerOfMass As Double() = SwModel.Extension.CreateMassProperty().CenterOfMass
         ''Re-activate the original configuration
-        SwModel.ShowConfiguration2(AssemConfig.Name)
+        SwModel.ShowConfiguration2(originalConfig.Name)
         ''Create a transform at the center of mass with a rotation of 180 deg about X
-        Dim _mathutil = SwApp.GetMathUtility()
-        Dim transform = _mathutil.CreateTransform(Nothing)
+        Dim transform = SwApp.GetMathUtility().CreateTransform(Nothing)
         ' ArrayData holds 16 doubles: indices 0-8 are the rotation, 9-11 the translation, 12 the
         ' scale, and 13-15 are unused. The diagonal 1, -1, -1 is a 180° turn about X, so Y and Z
         ' flip sign.
         Dim rot180 As Double() = {1, 0, 0, 0, -1, 0, 0, 0, -1, 0, 0, 0, 1, 0, 0, 0}
         ' If no center of mass comes back, the translation stays at the origin and only the
         ' rotation is applied.
-        If massprops IsNot Nothing AndAlso massprops.Length >= 3 Then
-            rot180(9) = massprops(0)
-            rot180(10) = massprops(1)
-            rot180(11) = massprops(2)
+        If centerOfMass IsNot Nothing AndAlso centerOfMass.Length >= 3 Then
+            rot180(9) = centerOfMass(0)
+            rot180(10) = centerOfMass(1)
+            rot180(11) = centerOfMass(2)
         End If
         ' Set rotation and translation of transform
         transform.ArrayData = rot180
@@ -132,8 +127,7 @@ Public Class Document
         Dim com As MathTransform = GetCenterOfMassTransformation()
 
         ''Generate part normal using part coordinate system
-        Dim objArray = CObj(New Double() {0, 0, 1})
-        Dim vector As MathVector = SwApp.GetMathUtility().CreateVector(objArray)
+        Dim vector As MathVector = SwApp.GetMathUtility().CreateVector(New Double() {0, 0, 1})
         ' The 180° X rotation maps (0,0,1) to (0,0,-1), so the normal points down the part's Z
         ' axis.
         Return vector.MultiplyTransform(com)
@@ -144,16 +138,14 @@ Public Class Document
             ignore = New List(Of String)()
         End If
 
-        Dim extension = SwModel.Extension
-        Dim cpm As CustomPropertyManager = extension.CustomPropertyManager(sourceConfig)
-        Dim targetExtension = target.Extension
-        Dim targetCpm As CustomPropertyManager = targetExtension.CustomPropertyManager(targetConfig)
+        Dim cpm As CustomPropertyManager = SwModel.Extension.CustomPropertyManager(sourceConfig)
+        Dim targetCpm As CustomPropertyManager = target.Extension.CustomPropertyManager(targetConfig)
 
         ' GetNames returns Nothing when the configuration has no properties; nothing is copied
         ' then.
-        Dim PropNames As String() = DirectCast(cpm.GetNames(), String())
-        If PropNames IsNot Nothing Then
-            For Each propName As String In PropNames
+        Dim propNames As String() = DirectCast(cpm.GetNames(), String())
+        If propNames IsNot Nothing Then
+            For Each propName As String In propNames
                 If ignore.Contains(propName) Then
                     Continue For
                 End If
@@ -161,7 +153,7 @@ Public Class Document
                 Dim propVal As String = Nothing
                 ' Get4 puts the evaluated value in its last argument, so only that evaluated text
                 ' is copied, not the raw expression.
-                cpm.[Get4](propName, False, resolve, propVal)
+                cpm.Get4(propName, False, resolve, propVal)
 
                 ' Every property is written as text, whatever its source type, and replaces any
                 ' value of the same name on the target.
@@ -177,8 +169,7 @@ Public Class Document
     End Function
 
     Public Function CopyCustomProperty(sourceConfig As String, sourcePropName As String, sourcePropType As Integer, sourcePropValue As String, target As ModelDoc2, targetConfig As String) As Boolean
-        Dim targetExtension = target.Extension
-        Dim targetCpm As CustomPropertyManager = targetExtension.CustomPropertyManager(targetConfig)
+        Dim targetCpm As CustomPropertyManager = target.Extension.CustomPropertyManager(targetConfig)
 
         ' This replaces any existing value of the same name on the target configuration.
         targetCpm.Add3(sourcePropName, sourcePropType, sourcePropValue, CInt(swCustomPropertyAddOption_e.swCustomPropertyReplaceValue))
