@@ -1,6 +1,6 @@
 Public Class UrlBuilder
     Private ReadOnly _scheme As String
-    Private ReadOnly _authority As String
+    Private ReadOnly _host As String
     Private ReadOnly _queries As Dictionary(Of String, Object)
     Private _port As Integer?
 
@@ -8,13 +8,13 @@ Public Class UrlBuilder
         Me.New("http://", host)
     End Sub
 
-    Public Sub New(ByVal authority As String, ByVal host As String)
-        Me.New(authority, host, 80)
+    Public Sub New(ByVal scheme As String, ByVal host As String)
+        Me.New(scheme, host, 80)
     End Sub
 
-    Public Sub New(ByVal authority As String, ByVal host As String, ByVal port As Integer?)
-        _scheme = authority.Replace("://", "") & "://"
-        _authority = host
+    Public Sub New(ByVal scheme As String, ByVal host As String, ByVal port As Integer?)
+        _scheme = scheme.Replace("://", "") & "://"
+        _host = host
         _queries = New Dictionary(Of String, Object)()
         _port = port
     End Sub
@@ -26,14 +26,14 @@ Public Class UrlBuilder
     End Function
 
     Public Overrides Function ToString() As String
-        Dim urlBuilder = New System.Text.StringBuilder().Append(_scheme).Append(_authority)
+        Dim urlBuilder = New System.Text.StringBuilder().Append(_scheme).Append(_host)
         If (_port.HasValue) Then
             urlBuilder.Append(":" & _port)
         End If
 
         ' Only values are URL-encoded, not keys. A Nothing value throws here when ToString is
         ' called on it.
-        Dim queryStrings = _queries.[Select](Function(p) p.Key & "=" & EncodeValue(p.Value.ToString())).ToList()
+        Dim queryStrings = _queries.Select(Function(p) p.Key & "=" & EncodeValue(p.Value.ToString())).ToList()
         Dim totalQueries = String.Join("&", queryStrings)
         urlBuilder.Append(If((totalQueries.Length > 0), ("?" & totalQueries), ""))
         Return urlBuilder.ToString()

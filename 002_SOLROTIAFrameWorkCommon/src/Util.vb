@@ -22,15 +22,15 @@ Module Util
         If TypeOf owner Is IWin32Window Then
             Return CType(owner, IWin32Window)
         End If
-        Dim _tmpIntPtr As IntPtr = Nothing
+        Dim handle As IntPtr = IntPtr.Zero
         If TypeOf owner Is Control Then
-            _tmpIntPtr = CType(owner, System.Windows.Forms.Control).Handle
+            handle = CType(owner, System.Windows.Forms.Control).Handle
         ElseIf TypeOf owner Is IntPtr Then
-            _tmpIntPtr = CType(owner, IntPtr)
+            handle = CType(owner, IntPtr)
         End If
         ' Any other input, including Nothing, falls through with a zero handle and is still
         ' wrapped; Nothing is never returned.
-        Return New WindowWrapper(_tmpIntPtr)
+        Return New WindowWrapper(handle)
     End Function
 #End Region
 

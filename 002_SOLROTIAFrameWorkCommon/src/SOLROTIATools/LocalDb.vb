@@ -71,7 +71,7 @@ Namespace SOLROTIATools
 #End Region
 
 #Region "Helper"
-      Private Shared Sub CallCmd(parameter As [String])
+      Private Shared Sub CallCmd(parameter As String)
       End Sub
 #End Region
 

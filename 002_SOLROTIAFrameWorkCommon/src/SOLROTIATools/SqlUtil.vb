@@ -181,8 +181,8 @@ Namespace SOLROTIATools
         ''' Обновление версии
         ''' </summary>
         Private Sub UpdateVersion(item As ITablesCheck, version As Version, ByRef returnError As Exception)
-            Dim tool As New SqlParameter("@tool", item.Tool.ToString())
-            If Execute("DELETE FROM " & QuoteName(VersionTable) & " WHERE [Tool] = @tool", returnError, tool) = Failed Then Return
+            Dim toolParameter As New SqlParameter("@tool", item.Tool.ToString())
+            If Execute("DELETE FROM " & QuoteName(VersionTable) & " WHERE [Tool] = @tool", returnError, toolParameter) = Failed Then Return
             Execute("INSERT INTO " & QuoteName(VersionTable) & " ([Tool], [Version]) VALUES (@tool, @version)", returnError, New SqlParameter("@tool", item.Tool.ToString()), New SqlParameter("@version", version.ToString()))
         End Sub
 
