@@ -1,4 +1,5 @@
 Imports SolidWorks.Interop.sldworks
+Imports SolidWorks.Interop.swconst
 Imports SOLROTIA.FrameWork
 Imports SOLROTIA.FrameWork.SolidWorks
 
@@ -18,8 +19,8 @@ Module Program
         Dim part = swApp.NewPart()
         part.AddFeature("Boss-Extrude1", "Extrusion").AddSubFeature("Sketch1", "ProfileFeature")
         part.AddConfiguration("Model").CenterOfMass = {0.01, 0.02, 0.03}
-        part.Extension.CustomPropertyManager("Default").Add3("Material", 30, "Steel", 2)
-        part.Extension.CustomPropertyManager("Default").Add3("Designer", 30, "SOLROTIA", 2)
+        part.Extension.CustomPropertyManager("Default").Add3("Material", swCustomInfoType_e.swCustomInfoText, "Steel", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
+        part.Extension.CustomPropertyManager("Default").Add3("Designer", swCustomInfoType_e.swCustomInfoText, "SOLROTIA", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
 
         Dim doc As New Document(swApp, part)
         Console.WriteLine("Features: " & String.Join(", ", doc.GetFeatureNameList(False)))

@@ -2,6 +2,7 @@
 ' not in this repository: only the members the add-in calls. The macro sheet of a model is its
 ' cells, name and value, kept in the model's custom properties.
 Imports SolidWorks.Interop.sldworks
+Imports SolidWorks.Interop.swconst
 Imports SOLROTIA.FrameWork.Common
 Imports SOLROTIAMacroSheet.Configuration
 
@@ -59,7 +60,7 @@ Namespace SOLROTIAMacroSheet.MacroSheet
         Private Shared Sub WriteCells(ByVal model As ModelDoc2, ByVal cells As IEnumerable(Of KeyValuePair(Of String, String)))
             Dim sheet = model.Extension.CustomPropertyManager("")
             For Each cell In cells
-                sheet.Add3(cell.Key, 30, cell.Value, 2)
+                sheet.Add3(cell.Key, swCustomInfoType_e.swCustomInfoText, cell.Value, swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
             Next
         End Sub
 
@@ -95,7 +96,7 @@ Namespace SOLROTIAMacroSheet.MacroSheet
         Public Sub RunOptionsUi()
             Dim settings = Me.Settings.LocalSettings
             Dim properties = GetType(LocalSettings).GetProperties().Where(Function(p) p.CanWrite).ToList()
-            Dim rows = GridForm.Edit("Optionen", {"Setting", "Value"}, properties.Select(Function(p) {p.Name, CStr(p.GetValue(settings).ToString())}), True, False)
+            Dim rows = GridForm.Edit("Optionen", {"Setting", "Value"}, properties.Select(Function(p) {p.Name, p.GetValue(settings).ToString()}), True, False)
             If rows Is Nothing Then Return
             For Each prop In properties
                 Dim text As String = rows.First(Function(r) r(0) = prop.Name)(1)

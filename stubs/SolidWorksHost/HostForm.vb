@@ -97,8 +97,8 @@ Public Class HostForm
     ''' Gives the document the properties of a template and shows it as the active one.
     ''' </summary>
     Private Sub NewDocument(model As ModelDoc2)
-        model.Extension.CustomPropertyManager("").Add3("Description", 30, model.GetTitle(), 2)
-        model.Extension.CustomPropertyManager("").Add3("Number", 30, "1000", 2)
+        model.Extension.CustomPropertyManager("").Add3("Description", swCustomInfoType_e.swCustomInfoText, model.GetTitle(), swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
+        model.Extension.CustomPropertyManager("").Add3("Number", swCustomInfoType_e.swCustomInfoText, "1000", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
         _status.Items(0).Text = model.GetTitle()
     End Sub
 

@@ -1,4 +1,5 @@
 Imports SolidWorks.Interop.sldworks
+Imports SolidWorks.Interop.swconst
 Imports SOLROTIA.FrameWork
 Imports SOLROTIA.FrameWork.SolidWorks
 Imports Xunit
@@ -40,10 +41,10 @@ Public Class DocumentTests
     Public Sub CustomPropertiesAreCopiedAllWithIgnoreListOrOne()
         Dim doc = PartWithExtrusion()
         Dim source = doc.SwModel.Extension.CustomPropertyManager("Default")
-        source.Add3("Material", 30, "Steel", 2)
-        source.Add3("Weight", 30, "12", 2)
+        source.Add3("Material", swCustomInfoType_e.swCustomInfoText, "Steel", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
+        source.Add3("Weight", swCustomInfoType_e.swCustomInfoText, "12", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
         Dim target = _app.NewPart()
-        target.Extension.CustomPropertyManager("").Add3("Weight", 30, "1", 2)
+        target.Extension.CustomPropertyManager("").Add3("Weight", swCustomInfoType_e.swCustomInfoText, "1", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
         Assert.True(doc.CopyCustomProperties("Default", target, "", New List(Of String) From {"Weight"}))
         Assert.Equal({"Weight", "Material"}, CType(target.Extension.CustomPropertyManager("").GetNames(), String()))
         Dim value As String = Nothing
@@ -52,7 +53,7 @@ Public Class DocumentTests
         doc.CopyCustomProperties("Default", target, "")
         target.Extension.CustomPropertyManager("").Get4("Weight", False, Nothing, value)
         Assert.Equal("12", value)
-        doc.CopyCustomProperty("Default", "Finish", 30, "Painted", target, "Default")
+        doc.CopyCustomProperty("Default", "Finish", swCustomInfoType_e.swCustomInfoText, "Painted", target, "Default")
         target.Extension.CustomPropertyManager("Default").Get4("Finish", False, Nothing, value)
         Assert.Equal("Painted", value)
         Assert.True(doc.CopyCustomProperties("Empty", target, ""))

@@ -1,6 +1,8 @@
 Imports System.Windows.Forms
 Imports GalleLin
 Imports SolidWorks.Interop.sldworks
+Imports SolidWorks.Interop.swconst
+Imports SOLROTIA.FrameWork
 Imports SOLROTIA.FrameWork.SolidWorks
 Imports SOLROTIAMacroSheet.Configuration
 Imports SOLROTIAMacroSheet.MacroSheet
@@ -102,18 +104,18 @@ Public Class GalleLinTests
         Dim loadSheet = Group().Items(0)
         Assert.False(_app.GetCommandManager(7).IsEnabled(loadSheet))
         _app.NewPart()
-        Assert.Equal(1, _addin.MenuEnable())
+        Assert.Equal(CInt(VisStates.Enabled), _addin.MenuEnable())
         _app.NewAssembly()
         Assert.True(_app.GetCommandManager(7).IsEnabled(loadSheet))
         _app.NewDrawing()
-        Assert.Equal(0, _addin.MenuEnable())
+        Assert.Equal(CInt(VisStates.Disabled), _addin.MenuEnable())
     End Sub
 
     <Fact>
     Public Sub LoadSheetEditsTheValuesAndRebuilds()
         Connect()
         Dim part = _app.NewPart()
-        part.Extension.CustomPropertyManager("").Add3("Length", 30, "100", 2)
+        part.Extension.CustomPropertyManager("").Add3("Length", swCustomInfoType_e.swCustomInfoText, "100", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
         Answer(Sub(f)
                    Grid(f).Rows(0).Cells(1).Value = "250"
                    Find(Of Button)(f, "cmdOK").PerformClick()
@@ -127,7 +129,7 @@ Public Class GalleLinTests
     Public Sub AdministrationShowsErrorsAndLetsAdminsAddAndRemoveCells()
         Connect()
         Dim part = _app.NewPart()
-        part.Extension.CustomPropertyManager("").Add3("Old", 30, "1", 2)
+        part.Extension.CustomPropertyManager("").Add3("Old", swCustomInfoType_e.swCustomInfoText, "1", swCustomPropertyAddOption_e.swCustomPropertyReplaceValue)
         Dim message As String = Nothing
         Answer(Sub(f)
                    message = MessageText(f)
